@@ -75,7 +75,7 @@ Public Class Site
 
     ''' <summary>The value of an attribute of the element with the given id suffix, e.g. the iframe's src.</summary>
     Public Function AttributeOf(ByVal idSuffix As String, ByVal name As String) As String
-        Return Attribute(Regex.Match(Html, "<[a-z]+ [^>]*id=""[^""]*_" & Regex.Escape(idSuffix) & """[^>]*>").Value, name)
+        Return Attribute(Regex.Match(Html, "<[a-z]+ [^>]*id=""[^""]*_" & Regex.Escape(idSuffix) & "(_\d+)?""[^>]*>").Value, name)
     End Function
 
 End Class
