@@ -24,6 +24,7 @@ Public Class EditTabCssTests
         Assert.Equal("008000", site.AttributeOf("txtHFontColor", "value"))
         Assert.Equal("008000", site.AttributeOf("txtAFontColor", "value"))
         Assert.Equal("{hash:false}", site.AttributeOf("txtABackColor", "data-jscolor"))
+        Assert.Equal("Verdana", Selected("txtFontFamily"))
         Assert.Equal("12px", Selected("txtHFontSize"))
         Assert.Equal("Normal", Selected("txtFontStyle"))
         Assert.Equal("Bold", Selected("txtAFontWeight"))
