@@ -4,13 +4,7 @@ Imports DotNetNuke.Common.Utilities
 
 Namespace Security
     Public Enum SecurityAccessLevel
-        ControlPanel = -3
-        SkinObject = -2
-        Anonymous = -1
-        View = 0
         Edit = 1
-        Admin = 2
-        Host = 3
     End Enum
 End Namespace
 
