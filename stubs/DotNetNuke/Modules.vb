@@ -108,12 +108,6 @@ Namespace Entities.Modules.Actions
     Public Class ModuleActionCollection
         Inherits CollectionBase
 
-        Default Public ReadOnly Property Item(ByVal index As Integer) As ModuleAction
-            Get
-                Return CType(List(index), ModuleAction)
-            End Get
-        End Property
-
         Public Function Add(ByVal ID As Integer, ByVal Title As String, ByVal CmdName As String, ByVal CmdArg As String, ByVal Icon As String, ByVal Url As String, ByVal UseActionEvent As Boolean, ByVal Secure As Security.SecurityAccessLevel, ByVal Visible As Boolean, ByVal NewWindow As Boolean) As ModuleAction
             Dim action As New ModuleAction With {.ID = ID, .Title = Title, .CommandName = CmdName, .Url = Url, .Visible = Visible}
             List.Add(action)
