@@ -40,7 +40,7 @@ Public Class CommonClass
         _list.Add("16px", "16")
         _list.Add("18px", "18")
         _list.Add("20px", "20")
-        _list.Add("22px", "24")
+        _list.Add("22px", "22")
         _list.Add("38px", "38")
         Return _list
     End Function

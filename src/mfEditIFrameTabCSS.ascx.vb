@@ -77,12 +77,12 @@ Partial Class mfEditIFrameTabCSS
             ' The flag is stored even when the stylesheet below is not written.
             objModules.UpdateModuleSetting(ModuleId, "IsDefaultCSS", chkDefault.Checked.ToString)
             Dim strScript As New StringBuilder()
-            ' When default styling is checked, only the flag is stored, no per-module file is
-            ' written, and any earlier one is left in place.
+            ' The stylesheet is built from Settings, not from the controls. It holds whatever
+            ' values Settings carries in this request.
+            SaveCssProperty()
+            ' When default styling is checked, no per-module file is written, and any earlier one
+            ' is left in place.
             If chkDefault.Checked = False Then
-                ' The stylesheet is built from Settings, not from the controls. It holds whatever
-                ' values Settings carries in this request.
-                SaveCssProperty()
 
                 ' Class names carry the module id so several instances on a page do not clash. For
                 ' ModuleId 42 this gives a.mfTabs_42, a.mfTabs_42:hover and a.mfTabsActive_42,

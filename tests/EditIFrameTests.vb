@@ -9,12 +9,12 @@ Public Class EditIFrameTests
         Call New Controller().mfTabIFrame_AddTab(New mfIFrameTabs_Entity With {.ModuleId = moduleId, .TabName = "Tab", .TabSrc = "http://example.org/"})
         site.Open("/Default.aspx?mid=" & moduleId & "&ctl=EditIFrame")
         site.Click("Save", New Dictionary(Of String, String) From {
-            {site.FieldName("txtHeaderText"), "Top"}, {site.FieldName("txtFooterText"), "Bottom"},
+            {site.FieldName("txtHeaderText"), "Hello <b>world</b>"}, {site.FieldName("txtFooterText"), "Bottom"},
             {site.FieldName("txtHeight"), "420"}, {site.FieldName("txtWidth"), "640"}, {site.FieldName("cbAutoheight"), Nothing},
             {site.FieldName("cboScrolling"), "no"}, {site.FieldName("cboBorder"), "1"}})
 
         Assert.Equal("/Default.aspx?mid=" & moduleId, site.Url)
-        Assert.Contains(">Top</span>", site.Html)
+        Assert.Contains(">Hello <b>world</b></span>", site.Html)
         Assert.Contains(">Bottom</span>", site.Html)
         Assert.Equal("420", site.AttributeOf("htmIFrame", "height"))
         Assert.Equal("640", site.AttributeOf("htmIFrame", "width"))
@@ -25,7 +25,7 @@ Public Class EditIFrameTests
         site.Open("/Default.aspx?mid=" & moduleId & "&ctl=EditIFrame")
         Assert.Equal("420", site.AttributeOf("txtHeight", "value"))
         Assert.Equal("640", site.AttributeOf("txtWidth", "value"))
-        Assert.Matches("Top\s*</textarea>", site.Html)
+        Assert.Matches("Hello &lt;b&gt;world&lt;/b&gt;\s*</textarea>", site.Html)
         Assert.Contains("<option selected=""selected"" value=""no"">", site.Html)
         Assert.Contains("<option selected=""selected"" value=""1"">", site.Html)
         Assert.DoesNotContain("checked", site.AttributeOf("cbAutoheight", "checked"))

@@ -28,7 +28,7 @@ Public Class EditTabCssTests
         Assert.Equal("12px", Selected("txtHFontSize"))
         Assert.Equal("Normal", Selected("txtFontStyle"))
         Assert.Equal("Bold", Selected("txtAFontWeight"))
-        Assert.Contains("<option value=""38px"">38</option>", site.Html)
+        Assert.Contains("<option value=""22px"">22</option>", site.Html)
         Assert.Contains("<option value=""DejaVu Sans"">", site.Html)
         Assert.Equal("checked", site.AttributeOf("chkDefault", "checked"))
     End Sub
@@ -56,12 +56,14 @@ Public Class EditTabCssTests
     End Sub
 
     <Fact>
-    Public Sub ApplyWithDefaultStoresOnlyTheFlagAndTheViewUsesThePlainClasses()
+    Public Sub ApplyWithDefaultStoresTheValuesWritesNoStylesheetAndTheViewUsesThePlainClasses()
         OpenScreen()
         site.Click("Apply", New Dictionary(Of String, String) From {{site.FieldName("txtFontColor"), "FF0000"}})
         Assert.Equal("True", Db.Setting(moduleId, "IsDefaultCSS"))
-        Assert.Null(Db.Setting(moduleId, "tabFontColor"))
+        Assert.Equal("FF0000", Db.Setting(moduleId, "tabFontColor"))
+        Assert.Equal("12px", Db.Setting(moduleId, "aTabFontSize"))
         Assert.Contains("class=""mfTabs""", site.Html)
+        Assert.Equal(Net.HttpStatusCode.NotFound, New HttpClient().GetAsync(Site.Root & "/DesktopModules/mfTabIFrame/" & moduleId & "_Module.css").Result.StatusCode)
     End Sub
 
     <Fact>
