@@ -153,28 +153,33 @@ Public Class SqlDataProvider
         Dim dr As IDataReader = SqlHelper.ExecuteReader(ConnectionString, GetName(TabIFrameGetTab), param.ID, param.ModuleId)
         Dim t As New mfIFrameTabs_Entity
 
-        If dr.Read Then
+        Try
+            If dr.Read Then
 
-            t.ModuleId = dr.GetInt32(1)
-            t.TabId = dr.GetInt32(2)
-            t.TabName = dr.GetString(3)
-            t.TabSrc = dr.GetString(4)
+                t.ID = dr.GetInt32(0)
+                t.ModuleId = dr.GetInt32(1)
+                t.TabId = dr.GetInt32(2)
+                t.TabName = dr.GetString(3)
+                t.TabSrc = dr.GetString(4)
 
-            ' A web address is shown as stored. "FileID=42" skips the seven characters of
-            ' "FileID=" and looks up file 42 in the request's portal, giving folder plus file
-            ' name. Any other source leaves TabSrcView Nothing.
-            If t.TabSrc.Contains("http://") Or t.TabSrc.Contains("https://") Then
-                t.TabSrcView = dr.GetString(4)
-            ElseIf t.TabSrc.Contains("FileID=") Then
-                Dim iFileID As Integer = Integer.Parse(t.TabSrc.Substring(7))
-                Dim fileCtrl As New FileController()
-                Dim fileT As FileInfo = fileCtrl.GetFileById(iFileID, param.PortalId)
-                t.TabSrcView = fileT.Folder + fileT.FileName
+                ' A web address is shown as stored. "FileID=42" skips the seven characters of
+                ' "FileID=" and looks up file 42 in the request's portal, giving folder plus file
+                ' name. Any other source, or a file no longer in the store, leaves TabSrcView
+                ' Nothing.
+                If t.TabSrc.Contains("http://") Or t.TabSrc.Contains("https://") Then
+                    t.TabSrcView = dr.GetString(4)
+                ElseIf t.TabSrc.Contains("FileID=") Then
+                    Dim iFileID As Integer = Integer.Parse(t.TabSrc.Substring(7))
+                    Dim fileCtrl As New FileController()
+                    Dim fileT As FileInfo = fileCtrl.GetFileById(iFileID, param.PortalId)
+                    If fileT IsNot Nothing Then t.TabSrcView = fileT.Folder + fileT.FileName
+                End If
+
             End If
 
-        End If
-
-        dr.Close()
+        Finally
+            dr.Close()
+        End Try
 
         Return t
 
@@ -186,30 +191,33 @@ Public Class SqlDataProvider
         Dim dr As IDataReader = SqlHelper.ExecuteReader(ConnectionString, GetName(TabIFrameGetTabs), param.ModuleId)
         Dim c As New mfIFrameTabs_Collection
 
-        While dr.Read
-            Dim t As New mfIFrameTabs_Entity
+        Try
+            While dr.Read
+                Dim t As New mfIFrameTabs_Entity
 
-            t.ID = dr.GetInt32(0)
-            t.ModuleId = dr.GetInt32(1)
-            t.TabId = dr.GetInt32(2)
-            t.TabName = dr.GetString(3)
-            t.TabSrc = dr.GetString(4)
+                t.ID = dr.GetInt32(0)
+                t.ModuleId = dr.GetInt32(1)
+                t.TabId = dr.GetInt32(2)
+                t.TabName = dr.GetString(3)
+                t.TabSrc = dr.GetString(4)
 
-            ' Same source resolution as GetTab. PortalId comes from the request entity, not from
-            ' the row.
-            If t.TabSrc.Contains("http://") Or t.TabSrc.Contains("https://") Then
-                t.TabSrcView = dr.GetString(4)
-            ElseIf t.TabSrc.Contains("FileID=") Then
-                Dim iFileID As Integer = Integer.Parse(t.TabSrc.Substring(7))
-                Dim fileCtrl As New FileController()
-                Dim fileT As FileInfo = fileCtrl.GetFileById(iFileID, param.PortalId)
-                t.TabSrcView = fileT.Folder + fileT.FileName
-            End If
+                ' Same source resolution as GetTab. PortalId comes from the request entity, not from
+                ' the row.
+                If t.TabSrc.Contains("http://") Or t.TabSrc.Contains("https://") Then
+                    t.TabSrcView = dr.GetString(4)
+                ElseIf t.TabSrc.Contains("FileID=") Then
+                    Dim iFileID As Integer = Integer.Parse(t.TabSrc.Substring(7))
+                    Dim fileCtrl As New FileController()
+                    Dim fileT As FileInfo = fileCtrl.GetFileById(iFileID, param.PortalId)
+                    If fileT IsNot Nothing Then t.TabSrcView = fileT.Folder + fileT.FileName
+                End If
 
-            c.Add(t)
-        End While
+                c.Add(t)
+            End While
 
-        dr.Close()
+        Finally
+            dr.Close()
+        End Try
 
         Return c
 

@@ -77,9 +77,10 @@ Partial Class mfEditIFrameTabCSS
             ' The flag is stored even when the stylesheet below is not written.
             objModules.UpdateModuleSetting(ModuleId, "IsDefaultCSS", chkDefault.Checked.ToString)
             Dim strScript As New StringBuilder()
-            ' The stylesheet is built from Settings, not from the controls. It holds whatever
-            ' values Settings carries in this request.
+            ' The stylesheet is built from Settings, not from the controls, so Settings is read
+            ' again once the values are saved.
             SaveCssProperty()
+            Dim Settings As Hashtable = objModules.GetModuleSettings(ModuleId)
             ' When default styling is checked, no per-module file is written, and any earlier one
             ' is left in place.
             If chkDefault.Checked = False Then
@@ -115,7 +116,6 @@ Partial Class mfEditIFrameTabCSS
                 strScript.Append(vbTab + "Color : #" + CStr(Settings("aTabFontColor")) + " !important;" + vbCrLf)
                 strScript.Append(vbTab + "Background-Color : #" + CStr(Settings("aTabBackColor")) + ";" + vbCrLf)
                 strScript.Append("}" + vbCrLf + vbCrLf)
-                strScript.Append("}")
                 ' Overwrite is True so an existing file for this module does not make the copy
                 ' throw. The StreamWriter below opens the file for overwrite, so the file ends up
                 ' holding only the generated rules.
@@ -125,7 +125,8 @@ Partial Class mfEditIFrameTabCSS
                 str.Close()
             End If
             Response.Redirect(NavigateURL(), True)
-        Catch
+        Catch exc As Exception
+            ProcessModuleLoadException(Me, exc)
         End Try
     End Sub
 

@@ -30,6 +30,7 @@ Public Class ControllerTests
         query.ID = tabs(1).ID
         Dim found As mfIFrameTabs_Entity = controller.mfTabIFrame_GetTab(query)
         Assert.Equal("two", found.TabName)
+        Assert.Equal(tabs(1).ID, found.ID)
         Assert.Equal("http://example.org/two", found.TabSrcView)
         ' Another module's ID finds nothing.
         query.ModuleId = Db.NewModule()
@@ -86,6 +87,11 @@ Public Class ControllerTests
         query.ID = controller.mfTabIFrame_GetTabs(query)(0).ID
         Assert.Equal("docs/page.htm", controller.mfTabIFrame_GetTab(query).TabSrcView)
         Assert.Equal("docs/page.htm", controller.mfTabIFrame_GetTabs(query)(0).TabSrcView)
+        ' A file no longer in the store leaves the source empty; the tab still loads.
+        controller.mfTabIFrame_AddTab(Tab("gone", "FileID=0"))
+        query.ID = controller.mfTabIFrame_GetTabs(query)(1).ID
+        Assert.Null(controller.mfTabIFrame_GetTab(query).TabSrcView)
+        Assert.Equal("gone", controller.mfTabIFrame_GetTabs(query)(1).TabName)
     End Sub
 
 End Class

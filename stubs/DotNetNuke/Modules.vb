@@ -58,12 +58,13 @@ Namespace Entities.Modules
         Public Property ModuleId As Integer = -1
         Public Property PortalId As Integer
 
-        ''' <summary>Read from the host's settings table on each use.</summary>
+        ''' <summary>Read from the host's settings table once a request, when the host loads the module (Init).</summary>
         Public ReadOnly Property Settings As Hashtable
-            Get
-                Return New ModuleController().GetModuleSettings(ModuleId)
-            End Get
-        End Property
+
+        Protected Overrides Sub OnInit(ByVal e As EventArgs)
+            _Settings = New ModuleController().GetModuleSettings(ModuleId)
+            MyBase.OnInit(e)
+        End Sub
 
         Public ReadOnly Property LocalResourceFile As String
             Get
