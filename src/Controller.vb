@@ -120,7 +120,7 @@ Public Class Controller
 
 #End Region
 
-#Region "Plave Holders"
+#Region "Place Holders"
 
     ''' <summary>
     ''' These are shared names for iframe attributes, setting keys and CSS fragments. Renaming a

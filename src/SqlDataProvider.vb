@@ -18,7 +18,7 @@ Public Class SqlDataProvider
     Inherits DataProvider
 
 #Region " Private Members "
-    ' Standard Constants "
+    ' Standard Constants
 
     Private Const ObjectPrefix As String = ""
     Private Const ConnectionStringProperty As String = "connectionString"

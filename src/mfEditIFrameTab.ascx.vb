@@ -23,17 +23,17 @@ Partial Public Class mfEditIFrameTab
     ''' a wrong ID, and the casts that follow then fail.
     ''' </summary>
     Private NotInheritable Class ControlNames
-        Public Const IFrmaeTabName As String = "txtTabName"
-        Public Const IFrmaeTabSrc As String = "txtTabSource"
-        Public Const IFrmaeID As String = "hdnID"
-        Public Const IFrmaeTabId As String = "lblTabId"
-        Public Const IFrmaeTabIdTextBox As String = "txtTabId"
+        Public Const IFrameTabName As String = "txtTabName"
+        Public Const IFrameTabSrc As String = "txtTabSource"
+        Public Const IFrameID As String = "hdnID"
+        Public Const IFrameTabId As String = "lblTabId"
+        Public Const IFrameTabIdTextBox As String = "txtTabId"
 
-        Public Const IFrmaeImgUp As String = "imgUp"
-        Public Const IFrmaeImgDown As String = "imgDn"
+        Public Const IFrameImgUp As String = "imgUp"
+        Public Const IFrameImgDown As String = "imgDn"
 
-        Public Const IFrmaeISInternalSRCView As String = "chkIsInternalSrcView"
-        Public Const IFrmaeISInternalSRC As String = "chkIsInternalSrc"
+        Public Const IFrameISInternalSRCView As String = "chkIsInternalSrcView"
+        Public Const IFrameISInternalSRC As String = "chkIsInternalSrc"
 
     End Class
 
@@ -81,7 +81,7 @@ Partial Public Class mfEditIFrameTab
 
             ' The hidden field carries the record ID; a non-numeric value makes the conversion
             ' throw, and the Catch below handles it.
-            objmfIFrameTabs_Entity.ID = CType(CType(row.FindControl(ControlNames.IFrmaeID), HiddenField).Value, Integer)
+            objmfIFrameTabs_Entity.ID = CType(CType(row.FindControl(ControlNames.IFrameID), HiddenField).Value, Integer)
             objmfIFrameTabs_Entity.ModuleId = ModuleId
 
             Dim objController As New Controller()
@@ -100,10 +100,10 @@ Partial Public Class mfEditIFrameTab
             Dim objmfIFrameTabs_Entity As New mfIFrameTabs_Entity
             Dim row As GridViewRow = grdTabbedIframe.Rows(e.RowIndex)
 
-            objmfIFrameTabs_Entity.ID = CType(CType(row.FindControl(ControlNames.IFrmaeID), HiddenField).Value, Integer)
+            objmfIFrameTabs_Entity.ID = CType(CType(row.FindControl(ControlNames.IFrameID), HiddenField).Value, Integer)
             objmfIFrameTabs_Entity.ModuleId = ModuleId
-            objmfIFrameTabs_Entity.TabName = CType(row.FindControl(ControlNames.IFrmaeTabName), TextBox).Text
-            objmfIFrameTabs_Entity.TabSrc = CType(row.FindControl(ControlNames.IFrmaeTabSrc), UI.UserControls.UrlControl).Url
+            objmfIFrameTabs_Entity.TabName = CType(row.FindControl(ControlNames.IFrameTabName), TextBox).Text
+            objmfIFrameTabs_Entity.TabSrc = CType(row.FindControl(ControlNames.IFrameTabSrc), UI.UserControls.UrlControl).Url
 
             Dim strValidEntry As String = isValidEntry(objmfIFrameTabs_Entity)
             ' Any non-empty result means at least one check failed, so nothing is saved and the
@@ -163,17 +163,17 @@ Partial Public Class mfEditIFrameTab
 
         If (e.Row.RowType = DataControlRowType.DataRow) Then
 
-            Dim tabId As Integer = CType(CType(e.Row.FindControl(ControlNames.IFrmaeTabId), Label).Text, Integer)
+            Dim tabId As Integer = CType(CType(e.Row.FindControl(ControlNames.IFrameTabId), Label).Text, Integer)
 
             ' TabId 1 is the first position, so that row gets no Up button.
             If (tabId = 1) Then
-                Dim imgUp As ImageButton = CType(e.Row.FindControl(ControlNames.IFrmaeImgUp), ImageButton)
+                Dim imgUp As ImageButton = CType(e.Row.FindControl(ControlNames.IFrameImgUp), ImageButton)
                 imgUp.Enabled = False
             End If
 
             ' The row whose TabId equals the last position from LastTab gets no Down button.
             If (objController.mfTabIFrame_LastTab(objmfIFrameTabs_Entity) = tabId) Then
-                Dim imgDown As ImageButton = CType(e.Row.FindControl(ControlNames.IFrmaeImgDown), ImageButton)
+                Dim imgDown As ImageButton = CType(e.Row.FindControl(ControlNames.IFrameImgDown), ImageButton)
                 imgDown.Enabled = False
             End If
         End If
@@ -189,9 +189,9 @@ Partial Public Class mfEditIFrameTab
 
             Dim objmfIFrameTabs_Entity As New mfIFrameTabs_Entity()
 
-            objmfIFrameTabs_Entity.ID = CType(CType(rowOld.FindControl(ControlNames.IFrmaeID), HiddenField).Value, Integer)
+            objmfIFrameTabs_Entity.ID = CType(CType(rowOld.FindControl(ControlNames.IFrameID), HiddenField).Value, Integer)
             objmfIFrameTabs_Entity.ModuleId = ModuleId
-            objmfIFrameTabs_Entity.TabId = CType(CType(rowOld.FindControl(ControlNames.IFrmaeTabId), Label).Text, Integer)
+            objmfIFrameTabs_Entity.TabId = CType(CType(rowOld.FindControl(ControlNames.IFrameTabId), Label).Text, Integer)
 
             Dim objController As New Controller()
 
@@ -211,9 +211,9 @@ Partial Public Class mfEditIFrameTab
                 Dim rowOld As GridViewRow = grdTabbedIframe.Rows(intindex)
 
                 Dim objmfIFrameTabs_Entity As New mfIFrameTabs_Entity
-                objmfIFrameTabs_Entity.ID = CType(CType(rowOld.FindControl(ControlNames.IFrmaeID), HiddenField).Value, Integer)
+                objmfIFrameTabs_Entity.ID = CType(CType(rowOld.FindControl(ControlNames.IFrameID), HiddenField).Value, Integer)
                 objmfIFrameTabs_Entity.ModuleId = ModuleId
-                objmfIFrameTabs_Entity.TabId = CType(CType(rowOld.FindControl(ControlNames.IFrmaeTabId), Label).Text, Integer)
+                objmfIFrameTabs_Entity.TabId = CType(CType(rowOld.FindControl(ControlNames.IFrameTabId), Label).Text, Integer)
 
                 Dim objController As New Controller()
 

@@ -80,7 +80,7 @@ Partial Public Class mfTabIFrame
 
                 lb = New LinkButton()
 
-                ' The button ID is the tab record ID as text. Populate_tab_ifrmae and
+                ' The button ID is the tab record ID as text. Populate_tab_iframe and
                 ' Populate_tab_css look buttons up by this ID, so the two must stay the same.
                 lb.ID = CStr(tabInstance.ID)
                 lb.Text = tabInstance.TabName
@@ -106,7 +106,7 @@ Partial Public Class mfTabIFrame
                 If counter = 0 Then
                     ' On a postback this first shows the first tab. Tab_Command runs later in
                     ' the page cycle and overwrites src with the chosen tab.
-                    Populate_tab_ifrmae(tabInstance.ID)
+                    Populate_tab_iframe(tabInstance.ID)
                 End If
                 counter = tabInstance.ID
 
@@ -121,7 +121,7 @@ Partial Public Class mfTabIFrame
     Sub Tab_Command(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.CommandEventArgs)
         ' A non-numeric CommandName throws here.
         Dim tabid As Integer = CType(e.CommandName, Integer)
-        Populate_tab_ifrmae(tabid)
+        Populate_tab_iframe(tabid)
         Populate_tab_css(tabid)
     End Sub
 
@@ -129,7 +129,7 @@ Partial Public Class mfTabIFrame
 
 #Region "Member Functions"
 
-    Public Sub Populate_tab_ifrmae(ByVal intID As Integer)
+    Public Sub Populate_tab_iframe(ByVal intID As Integer)
 
         Try
             Dim lb As New LinkButton
