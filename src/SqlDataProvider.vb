@@ -49,11 +49,11 @@ Public Class SqlDataProvider
     Private Const TabIFrameGetCSSProperties As String = "mfTabCSS_GetProperties"
     Private Const TabIFrameDeleteCSS As String = "mfTabCSS_Delete"
 
-    Private Const IFrameParametersAddTab As String = "AddParameter"
-    Private Const IFrameParametersUpdateTab As String = "DeleteParameter"
-    Private Const IFrameParametersDeleteTab As String = "GetParameter"
-    Private Const IFrameParametersGetTab As String = "GetParameters"
-    Private Const IFrameParametersGetTabs As String = "UpdateParameter"
+    Private Const IFrameAddParameter As String = "AddParameter"
+    Private Const IFrameDeleteParameter As String = "DeleteParameter"
+    Private Const IFrameGetParameter As String = "GetParameter"
+    Private Const IFrameGetParameters As String = "GetParameters"
+    Private Const IFrameUpdateParameter As String = "UpdateParameter"
 
 #End Region
 
