@@ -97,10 +97,7 @@ Public Class Controller
     ''' Returns 1 or 0
     ''' <remarks>When 1, valid tab name</remarks>
     Public Function mfTabIFrame_GetValidTab(ByVal param As mfIFrameTabs_Entity) As Integer
-        ' The provider result is narrowed to Int16, and Convert.ToInt16 throws
-        ' OverflowException outside -32768..32767. Expected results are 1 for a valid name and
-        ' 0 otherwise.
-        Return Convert.ToInt16(DataProvider.Instance.mfTabIFrame_GetValidTab(param))
+        Return DataProvider.Instance.mfTabIFrame_GetValidTab(param)
     End Function
 
 #End Region

@@ -10,7 +10,6 @@ Public MustInherit Class DataProvider
 
 #Region "Shared/Static Methods"
 
-    Private Shared _provider As DataProvider = Nothing
     ' return the provider
     Public Shared Shadows Function Instance() As DataProvider
         Return objProvider

@@ -253,8 +253,7 @@ Public Class SqlDataProvider
     Public Overrides Function mfTabIFrame_LastTab(ByVal param As mfIFrameTabs_Entity) As Integer
         ' No result row (Nothing) converts to 0. A NULL value (DBNull) cannot be converted and
         ' throws InvalidCastException.
-        Dim i As Integer = CType(SqlHelper.ExecuteScalar(ConnectionString, GetName(TabIFrameLastTab), param.ModuleId), Integer)
-        Return i
+        Return CType(SqlHelper.ExecuteScalar(ConnectionString, GetName(TabIFrameLastTab), param.ModuleId), Integer)
     End Function
 
 #End Region
@@ -269,8 +268,7 @@ Public Class SqlDataProvider
     Public Overrides Function mfTabIFrame_GetValidTab(ByVal param As mfIFrameTabs_Entity) As Integer
         ' Name validity is checked within one module: ModuleId and TabName are sent in that order.
         ' The conversion behaves as in LastTab.
-        Dim i As Integer = CType(SqlHelper.ExecuteScalar(ConnectionString, GetName(TabIFrameValidTab), param.ModuleId, param.TabName), Integer)
-        Return i
+        Return CType(SqlHelper.ExecuteScalar(ConnectionString, GetName(TabIFrameValidTab), param.ModuleId, param.TabName), Integer)
     End Function
 
 #End Region

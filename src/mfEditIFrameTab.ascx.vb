@@ -311,7 +311,7 @@ Partial Public Class mfEditIFrameTab
             ' name saved when editing began, so saving a row unchanged is not reported as a
             ' duplicate of itself.
             If (objmfIFrameTabsEntity.TabName.ToUpper() = Convert.ToString(Settings("editTabName")).ToUpper()) = False _
-            And Convert.ToInt16(objController.mfTabIFrame_GetValidTab(objmfIFrameTabsEntity)) Then
+            And objController.mfTabIFrame_GetValidTab(objmfIFrameTabsEntity) Then
 
                 strValidEntry += "<li>Please Provide unique Tab Name.</li>"
             End If
