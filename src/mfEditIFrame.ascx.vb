@@ -69,11 +69,9 @@ Partial Public Class mfEditIFrame
             End Try
         End If
 
-        Dim x As String
-        x = CType(Settings.Item("x-autoheight"), String)
         ' A setting that is missing or not "True"/"False" parses as False, so the box starts
         ' unchecked. The checked state is written back because VB passes the property ByRef.
-        Boolean.TryParse(x, cbAutoheight.Checked)
+        Boolean.TryParse(CType(Settings.Item("x-autoheight"), String), cbAutoheight.Checked)
 
     End Sub
     Private Sub BindParameters(Optional ByVal ShowAddRow As Boolean = False)
@@ -102,9 +100,7 @@ Partial Public Class mfEditIFrame
                 oModules.UpdateModuleSetting(ModuleId, "scrolling", cboScrolling.SelectedValue)
                 oModules.UpdateModuleSetting(ModuleId, "frameborder", cboBorder.SelectedValue)
 
-                Dim allowtrans As String
-                allowtrans = ""
-                oModules.UpdateModuleSetting(ModuleId, "allowtransparency", allowtrans)
+                oModules.UpdateModuleSetting(ModuleId, "allowtransparency", "")
 
                 ' redirect back to the page
                 Response.Redirect(NavigateURL(), True)

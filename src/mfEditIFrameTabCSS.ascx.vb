@@ -163,7 +163,6 @@ Partial Class mfEditIFrameTabCSS
     ''' exist as an item value in its list.
     ''' </summary>
     Private Sub GetTabCssProperty()
-        Dim objUserControls As New ModuleControlController
         txtFontFamily.Text = "Verdana"
         txtFontSize.Text = "12px"
         txtFontStyle.Text = "Normal"
@@ -172,7 +171,6 @@ Partial Class mfEditIFrameTabCSS
         txtBackColor.Value = "F3F3F3"
     End Sub
     Private Sub GetHoverTabCssProperty()
-        Dim objUserControls As New ModuleControlController
         txtHFontFamily.Text = "Verdana"
         txtHFontSize.Text = "12px"
         txtHFontStyle.Text = "Normal"
@@ -181,7 +179,6 @@ Partial Class mfEditIFrameTabCSS
         txtHBackColor.Value = "F3F3F3"
     End Sub
     Private Sub GetActiveTabCssProperty()
-        Dim objUserControls As New ModuleControlController
         txtAFontFamily.Text = "Verdana"
         txtAFontSize.Text = "12px"
         txtAFontStyle.Text = "Normal"
@@ -194,7 +191,6 @@ Partial Class mfEditIFrameTabCSS
     ''' one method requires the same change in the other and in cmdApplyCSS_Click.
     ''' </summary>
     Private Sub GetAllTabCssProperty()
-        Dim objUserControls As New ModuleControlController
         txtFontFamily.Text = CStr(Settings("tabFontFamily"))
         txtFontSize.Text = CStr(Settings("tabFontSize"))
         txtFontStyle.Text = CStr(Settings("tabFontStyle"))

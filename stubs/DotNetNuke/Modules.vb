@@ -47,9 +47,6 @@ Namespace Entities.Modules
         End Function
     End Class
 
-    Public Class ModuleControlController
-    End Class
-
     Public Class PortalModuleBase
         Inherits UserControl
 
