@@ -158,7 +158,6 @@ Partial Public Class mfEditIFrameTab
         Dim objmfIFrameTabs_Entity As New mfIFrameTabs_Entity
         objmfIFrameTabs_Entity.ModuleId = ModuleId
         Dim objController As New Controller()
-        objController.mfTabIFrame_LastTab(objmfIFrameTabs_Entity)
 
 
         If (e.Row.RowType = DataControlRowType.DataRow) Then
@@ -184,14 +183,12 @@ Partial Public Class mfEditIFrameTab
             ' The image button sits in a cell whose parent is the row, so Parent.Parent is the
             ' GridViewRow. Changing the template nesting breaks this cast.
             Dim row As GridViewRow = DirectCast(DirectCast(sender, Control).Parent.Parent, GridViewRow)
-            Dim intindex As Integer = row.RowIndex
-            Dim rowOld As GridViewRow = grdTabbedIframe.Rows(intindex)
 
             Dim objmfIFrameTabs_Entity As New mfIFrameTabs_Entity()
 
-            objmfIFrameTabs_Entity.ID = CType(CType(rowOld.FindControl(ControlNames.IFrameID), HiddenField).Value, Integer)
+            objmfIFrameTabs_Entity.ID = CType(CType(row.FindControl(ControlNames.IFrameID), HiddenField).Value, Integer)
             objmfIFrameTabs_Entity.ModuleId = ModuleId
-            objmfIFrameTabs_Entity.TabId = CType(CType(rowOld.FindControl(ControlNames.IFrameTabId), Label).Text, Integer)
+            objmfIFrameTabs_Entity.TabId = CType(CType(row.FindControl(ControlNames.IFrameTabId), Label).Text, Integer)
 
             Dim objController As New Controller()
 
@@ -207,13 +204,11 @@ Partial Public Class mfEditIFrameTab
     Protected Sub grdRowDown(ByVal sender As Object, ByVal e As ImageClickEventArgs)
             Try
                 Dim row As GridViewRow = DirectCast(DirectCast(sender, Control).Parent.Parent, GridViewRow)
-                Dim intindex As Integer = row.RowIndex
-                Dim rowOld As GridViewRow = grdTabbedIframe.Rows(intindex)
 
                 Dim objmfIFrameTabs_Entity As New mfIFrameTabs_Entity
-                objmfIFrameTabs_Entity.ID = CType(CType(rowOld.FindControl(ControlNames.IFrameID), HiddenField).Value, Integer)
+                objmfIFrameTabs_Entity.ID = CType(CType(row.FindControl(ControlNames.IFrameID), HiddenField).Value, Integer)
                 objmfIFrameTabs_Entity.ModuleId = ModuleId
-                objmfIFrameTabs_Entity.TabId = CType(CType(rowOld.FindControl(ControlNames.IFrameTabId), Label).Text, Integer)
+                objmfIFrameTabs_Entity.TabId = CType(CType(row.FindControl(ControlNames.IFrameTabId), Label).Text, Integer)
 
                 Dim objController As New Controller()
 
@@ -305,7 +300,7 @@ Partial Public Class mfEditIFrameTab
             If objController.mfTabIFrame_GetValidTab(objmfIFrameTabsEntity) Then
                 strValidEntry += "<li>Please Provide unique Tab Name.</li>"
             End If
-        ElseIf Not objmfIFrameTabsEntity.IsNew Then
+        Else
 
             ' Existing entries are checked only when the name differs, ignoring case, from the
             ' name saved when editing began, so saving a row unchanged is not reported as a
