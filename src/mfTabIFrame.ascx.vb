@@ -54,9 +54,9 @@ Partial Public Class mfTabIFrame
     Protected Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
-            Dim counter As Integer = 0
+            Dim previousID As Integer = 0
             Dim objmfIFrameTabs_Entity As New mfIFrameTabs_Entity
-            Dim objmfIFrameTabs_Collection As New mfIFrameTabs_Collection
+            Dim objmfIFrameTabs_Collection As mfIFrameTabs_Collection
             Dim mfController As New Controller
 
             ' Register style sheet
@@ -74,7 +74,7 @@ Partial Public Class mfTabIFrame
             Dim lb As LinkButton
 
             ' Buttons are rebuilt on every request, postbacks included, so a clicked tab's
-            ' Command event can still be raised after Load. counter holds the last tab ID
+            ' Command event can still be raised after Load. previousID holds the last tab ID
             ' seen; while it is zero, the next tab also loads the frame.
             For Each tabInstance In objmfIFrameTabs_Collection
 
@@ -103,12 +103,12 @@ Partial Public Class mfTabIFrame
 
                 spnTab.Controls.Add(lb)
 
-                If counter = 0 Then
+                If previousID = 0 Then
                     ' On a postback this first shows the first tab. Tab_Command runs later in
                     ' the page cycle and overwrites src with the chosen tab.
                     Populate_tab_iframe(tabInstance.ID)
                 End If
-                counter = tabInstance.ID
+                previousID = tabInstance.ID
 
             Next
 
@@ -120,9 +120,9 @@ Partial Public Class mfTabIFrame
 
     Sub Tab_Command(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.CommandEventArgs)
         ' A non-numeric CommandName throws here.
-        Dim tabid As Integer = CType(e.CommandName, Integer)
-        Populate_tab_iframe(tabid)
-        Populate_tab_css(tabid)
+        Dim intID As Integer = CType(e.CommandName, Integer)
+        Populate_tab_iframe(intID)
+        Populate_tab_css(intID)
     End Sub
 
 #End Region
@@ -132,7 +132,7 @@ Partial Public Class mfTabIFrame
     Public Sub Populate_tab_iframe(ByVal intID As Integer)
 
         Try
-            Dim lb As New LinkButton
+            Dim lb As LinkButton
             ' If no button has this ID, lb is Nothing and the next line throws into the Catch
             ' below.
             lb = CType(Me.FindControl(intID.ToString), LinkButton)
@@ -144,7 +144,7 @@ Partial Public Class mfTabIFrame
             End If
 
             Dim objQueryIFrameTabs_Entity As New mfIFrameTabs_Entity
-            Dim objmfIFrameTabs_Entity As New mfIFrameTabs_Entity
+            Dim objmfIFrameTabs_Entity As mfIFrameTabs_Entity
             Dim mfController As New Controller
             Dim strSrcView As String = String.Empty
             objQueryIFrameTabs_Entity.ID = intID
@@ -196,7 +196,7 @@ Partial Public Class mfTabIFrame
     ''' </summary>
     Private Sub Populate_tab_css(ByVal intid As Integer)
         Dim objmfIFrameTabs_Entity As New mfIFrameTabs_Entity
-        Dim objmfIFrameTabs_Collection As New mfIFrameTabs_Collection
+        Dim objmfIFrameTabs_Collection As mfIFrameTabs_Collection
         Dim mfController As New Controller
 
         objmfIFrameTabs_Entity.ModuleId = ModuleId
@@ -206,8 +206,6 @@ Partial Public Class mfTabIFrame
 
 
         For Each tabInstance In objmfIFrameTabs_Collection
-
-            lb = New LinkButton()
 
             If tabInstance.ID = intid Then
                 lb = CType(Me.FindControl(tabInstance.ID.ToString), LinkButton)
