@@ -6,16 +6,6 @@ Imports System
 Public NotInheritable Class mfIFrameTabs_Collection
     Inherits CollectionBase
 
-#Region " Private Members "
-
-    Private _id As Integer
-    Private _moduleid As Integer
-    Private _tabid As Integer
-    Private _tabname As String
-    Private _tabsrc As String
-
-#End Region
-
 #Region " Constructors "
 
     Default Property item(ByVal index As Integer) As mfIFrameTabs_Entity

@@ -1,7 +1,7 @@
 Imports System
 
 ''' <summary>
-''' One tab row. Identity lives in the nested UniqueKey, not in _id. TabSrcView is filled only
+''' One tab row. Identity lives in the nested UniqueKey. TabSrcView is filled only
 ''' by the provider's read methods.
 ''' </summary>
 Public Class mfIFrameTabs_Entity
@@ -10,7 +10,6 @@ Public Class mfIFrameTabs_Entity
 
     'Tabs
     Private _key As New UniqueKey
-    Private _id As Integer
     Private _moduleid As Integer
     Private _tabid As Integer
     Private _tabname As String
@@ -110,7 +109,7 @@ Public Class mfIFrameTabs_Entity
     End Property
 
     ''' <summary>
-    ''' Reads and writes go through Key; the _id field is not involved.
+    ''' Reads and writes go through Key.
     ''' </summary>
     Public Property ID() As Integer
         Get

@@ -6,16 +6,6 @@ Imports System
 Public NotInheritable Class mfTabCSS_Collection
     Inherits CollectionBase
 
-#Region " Private Members "
-
-    Private _id As Integer
-    Private _moduleid As Integer
-    Private _csstype As String
-    Private _tabcssproperty As String
-    Private _tabcssvalue As String
-
-#End Region
-
 #Region " Public Properties "
 
 

@@ -9,7 +9,6 @@ Public Class mfTabCSS_Entity
 #Region " Private Members "
 
     Private _key As New UniqueKey
-    Private _id As Integer
     Private _moduleid As Integer
     Private _csstype As String
     Private _tabcssproperty As String
@@ -78,7 +77,7 @@ Public Class mfTabCSS_Entity
     End Property
 
     ''' <summary>
-    ''' Reads and writes go through Key; the _id field is not involved.
+    ''' Reads and writes go through Key.
     ''' </summary>
     Public Property ID() As Integer
         Get
