@@ -71,7 +71,7 @@ Public Class Controller
 
 #End Region
 
-#Region "GetTab Id"
+#Region "Move Tab"
 
     ''' <summary>
     ''' mfTabIFrame_TabUp

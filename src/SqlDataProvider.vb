@@ -230,7 +230,7 @@ Public Class SqlDataProvider
 
 #End Region
 
-#Region "GetTab Id"
+#Region "Move Tab"
 
     Public Overrides Sub mfTabIFrame_TabUp(ByVal param As mfIFrameTabs_Entity)
         ' ID, ModuleId and TabId are sent in that order; TabDown uses the same order.

@@ -1,4 +1,4 @@
-''' <summary>The iframe settings screen (job 4).</summary>
+''' <summary>The iframe settings screen.</summary>
 Public Class EditIFrameTests
 
     Private ReadOnly site As New Site

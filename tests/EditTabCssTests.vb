@@ -1,6 +1,6 @@
 Imports System.Net.Http
 
-''' <summary>The tab colours and fonts screen (job 11).</summary>
+''' <summary>The tab colours and fonts screen.</summary>
 Public Class EditTabCssTests
 
     Private ReadOnly site As New Site

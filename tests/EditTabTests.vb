@@ -1,6 +1,6 @@
 Imports System.Text.RegularExpressions
 
-''' <summary>The tabs screen (jobs 5 to 9).</summary>
+''' <summary>The tabs screen.</summary>
 Public Class EditTabTests
 
     Private ReadOnly site As New Site

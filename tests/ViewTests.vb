@@ -1,4 +1,4 @@
-''' <summary>The view control on the started host site (jobs 1, 2, 3 and 10).</summary>
+''' <summary>The view control on the started host site.</summary>
 Public Class ViewTests
 
     Private ReadOnly site As New Site
